@@ -41,6 +41,7 @@ Public Class Form1
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+        Directory.CreateDirectory(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\DraneRio")
     End Sub
 
 #Region "Properties"
