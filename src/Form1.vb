@@ -1156,10 +1156,12 @@ Public Class Form1
             baseDir = WMPitem.getItemInfo("SourceURL").Remove(WMPitem.getItemInfo("SourceURL").LastIndexOf("\"), slash)
             baseDir = baseDir & "\folder.jpg"
             fileInfo = New FileInfo(baseDir)
-            ' With overwrite off, an existing folder.jpg is kept.
-            If replaceExistingArtProp = True And fileInfo.Exists = True Then
+            ' With overwrite off, an existing folder.jpg is kept. With it on, the file is deleted
+            ' once for each album, before it is written again.
+            If replaceExistingArtProp = True And fileInfo.Exists = True And Not WMPLastAlbumFile = baseDir Then
                 Try
                     fileInfo.Delete()
+                    fileInfo.Refresh()
                 Catch
                     AppendTextSafe(Constants.vbNewLine & "Failed to delete the album art file " & baseDir & Constants.vbNewLine, TxtOut)
                 End Try
