@@ -1238,7 +1238,7 @@ Public Class Form1
         ' 20,000 stay and the earlier text moves to OutputText, which writeLOG writes first. The
         ' reassignment fires this handler again, but 20,000 is under the threshold, so it stops.
         If TxtOut.Text.Length > 25000 Then
-            OutputText += TxtOut.Text.Substring(1, (TxtOut.Text.Length - 20000))
+            OutputText += TxtOut.Text.Substring(0, (TxtOut.Text.Length - 20000))
             TxtOut.Text = TxtOut.Text.Substring((TxtOut.Text.Length - 20000), 20000)
         End If
     End Sub
