@@ -27,8 +27,15 @@ Friend Class LibraryFile
         Return CType(parent.AppendChild(Document.CreateElement(name)), XmlElement)
     End Function
 
+    ''' <summary>
+    ''' Writes the file in a Finally block, which the Stop button's Thread.Abort waits for: the
+    ''' host program keeps its library whole when a caller's thread is stopped.
+    ''' </summary>
     Public Sub Save()
-        Document.Save(FilePath)
+        Try
+        Finally
+            Document.Save(FilePath)
+        End Try
     End Sub
 End Class
 
