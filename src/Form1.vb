@@ -561,11 +561,7 @@ Public Class Form1
             Dim actionAllow As Boolean = False
             Dim nodeCount As Integer = 1
             Dim failCheck As Integer = 0
-            ' The flag is only raised here, never lowered, so it stays True for later runs in the
-            ' same session.
-            If overwriteArt.Checked = True Then
-                replaceExistingArtProp = True
-            End If
+            replaceExistingArtProp = overwriteArt.Checked
             If CLIMode = True Then
                 ' CLI mode never builds a prompt, so this preset is the only thing that lets a
                 ' command-line run proceed.
@@ -1120,13 +1116,12 @@ Public Class Form1
                     fileInfo = fileList(0)
                 End If
             End If
-            ' Existing iTunes art is removed even when no image file was found, so with overwrite
-            ' on a track can end with no art.
-            For Each Artw As iTunesLib.IITArtwork In iTunesArtwork
-                Artw.Delete()
-            Next
             Try
                 If fileInfo.Exists Then
+                    ' Existing iTunes art is removed only when an image file was found to replace it.
+                    For Each Artw As iTunesLib.IITArtwork In iTunesArtwork
+                        Artw.Delete()
+                    Next
                     itunesfile.AddArtworkFromFile(fileInfo.FullName)
                     AppendTextSafe(Constants.vbNewLine & "Added artwork to " & itunesfile.Name & Constants.vbNewLine, TxtOut)
                 End If

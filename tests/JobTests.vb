@@ -57,7 +57,7 @@ Public Class JobTests
 
     ''' <summary>
     ''' Art comes from folder.jpg, or from a *_Large.jpg where there is none. Tracks with art keep
-    ''' it; with -OverwriteAlbumArt it is replaced, and removed where the folder has no image.
+    ''' it; with -OverwriteAlbumArt it is replaced, but kept where the folder has no image.
     ''' </summary>
     <Theory>
     <InlineData(False)>
@@ -72,7 +72,7 @@ Public Class JobTests
             </iTunes>,
             <WMP><%= Media("A", "One") %><%= Media("A", "Two") %><%= Media("B", "Three") %><%= Media("C", "Four") %></WMP>,
             If(overwrite, {"-AlbumArtToiTunes", "-OverwriteAlbumArt"}, {"-AlbumArtToiTunes"}))
-        Assert.Equal({Base64(Art), Base64(If(overwrite, Art, old)), Base64(OtherArt), If(overwrite, "", Base64(old))},
+        Assert.Equal({Base64(Art), Base64(If(overwrite, Art, old)), Base64(OtherArt), Base64(old)},
                      Values("iTunes.xml", "Track").Select(Function(track) track.Trim()))
         Assert.Contains("MusicBridge Action: AlbumArt finished", Log())
     End Sub
