@@ -581,10 +581,48 @@ Public Class Form1
                 AppendTextSafe(Constants.vbNewLine & "Error003: " & ex.Message & " " & Constants.vbNewLine, TxtOut)
                 Exit Sub
             End Try
+            If CLIMode = False Then
+                If syncDirection = syncTo.WMPtoiTunes Then
+                    promptString = "Do you really want to replace all iTunes info with WMP info?"
+                ElseIf syncDirection = syncTo.iTunesToWMP Then
+                    promptString = "Do you really want to replace all WMP info with iTunes info?"
+                ElseIf syncDirection = syncTo.AlbumArt Then
+                    promptString = "Do you really want to replace all iTunes album art from WMP?"
+                ElseIf syncDirection = syncTo.iTunesRatings Then
+                    promptString = "Do you really want to replace all WMP ratings from iTunes?"
+                ElseIf syncDirection = syncTo.WMPRatings Then
+                    promptString = "Do you really want to replace all iTunes ratings from WMP?"
+                ElseIf syncDirection = syncTo.iTunesRatingXMLExport Then
+                    promptString = "Do you really want to export all iTunes ratings?"
+                ElseIf syncDirection = syncTo.iTunesRatingsXMLImport Then
+                    promptString = "Do you really want to replace all iTunes ratings?"
+                ElseIf syncDirection = syncTo.AlbumArtToWMP Then
+                    promptString = "Do you really want to replace all WMP album art?"
+                ElseIf syncDirection = syncTo.synciTPLtoWMP Then
+                    If PLWarningFlag = PlayListStatus.PLTrue Then
+                        promptString = "Do you really want to replace all WMP playlists?"
+                    Else
+                        promptString = ""
+                    End If
+                End If
+            End If
+            ' PLWarningFlag makes a multi-playlist run prompt only once. The first playlist asks,
+            ' and Yes moves the flag to PLfalse, so later playlists get an empty prompt and
+            ' proceed through the ElseIf. No leaves actionAllow False, and the Else below sets
+            ' PLstop. The answer comes before the XML file or a WMP playlist is touched, so No
+            ' changes neither.
+            If Not promptString = "" Then
+                If MsgBox(promptString, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                    actionAllow = True
+                    PLWarningFlag = PlayListStatus.PLfalse
+                End If
+            ElseIf PLWarningFlag = PlayListStatus.PLfalse Then
+                actionAllow = True
+            End If
             'Set up an xmlfile if ratings are being exported
             Dim xmlWriter As XmlTextWriter
             ' If the file cannot be opened, the sync ends before any track is read.
-            If syncDirection = syncTo.iTunesRatingXMLExport Then
+            If syncDirection = syncTo.iTunesRatingXMLExport And actionAllow = True Then
                 Try
                     xmlWriter = New XmlTextWriter(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\DraneRio\itunesRatings.xml", Nothing)
                 Catch ex As Exception
@@ -603,7 +641,7 @@ Public Class Form1
             'Handling for the playlist sync
             Dim wmpPlaylist As WMPLib.IWMPPlaylist
             Dim wmppl As WMPLib.IWMPPlaylistArray
-            If syncDirection = syncTo.synciTPLtoWMP Then
+            If syncDirection = syncTo.synciTPLtoWMP And actionAllow = True Then
                 Try
                     wmppl = wmpPlayer.playlistCollection.getByName(iTunesPLName)
                     If wmppl.count > 0 Then
@@ -634,43 +672,6 @@ Public Class Form1
                     AppendTextSafe(Constants.vbNewLine & "Playlist match failed or user pressed stop button", TxtOut)
                     AppendTextSafe(Constants.vbNewLine & "Error004: " & ex.Message & " " & Constants.vbNewLine, TxtOut)
                 End Try
-            End If
-            If CLIMode = False Then
-                If syncDirection = syncTo.WMPtoiTunes Then
-                    promptString = "Do you really want to replace all iTunes info with WMP info?"
-                ElseIf syncDirection = syncTo.iTunesToWMP Then
-                    promptString = "Do you really want to replace all WMP info with iTunes info?"
-                ElseIf syncDirection = syncTo.AlbumArt Then
-                    promptString = "Do you really want to replace all iTunes album art from WMP?"
-                ElseIf syncDirection = syncTo.iTunesRatings Then
-                    promptString = "Do you really want to replace all WMP ratings from iTunes?"
-                ElseIf syncDirection = syncTo.WMPRatings Then
-                    promptString = "Do you really want to replace all iTunes ratings from WMP?"
-                ElseIf syncDirection = syncTo.iTunesRatingXMLExport Then
-                    promptString = "Do you really want to export all iTunes ratings?"
-                ElseIf syncDirection = syncTo.iTunesRatingsXMLImport Then
-                    promptString = "Do you really want to replace all iTunes ratings?"
-                ElseIf syncDirection = syncTo.AlbumArtToWMP Then
-                    promptString = "Do you really want to replace all WMP album art?"
-                ElseIf syncDirection = syncTo.synciTPLtoWMP Then
-                    If PLWarningFlag = PlayListStatus.PLTrue Then
-                        promptString = "Do you really want to replace all WMP playlists?"
-                    Else
-                        promptString = ""
-                    End If
-                End If
-            End If
-            ' PLWarningFlag makes a multi-playlist run prompt only once. The first playlist asks,
-            ' and Yes moves the flag to PLfalse, so later playlists get an empty prompt and
-            ' proceed through the ElseIf. No leaves actionAllow False, and the Else below sets
-            ' PLstop.
-            If Not promptString = "" Then
-                If MsgBox(promptString, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    actionAllow = True
-                    PLWarningFlag = PlayListStatus.PLfalse
-                End If
-            ElseIf PLWarningFlag = PlayListStatus.PLfalse Then
-                actionAllow = True
             End If
             If actionAllow = True Then
                 If Not syncDirection = syncTo.synciTPLtoWMP Then

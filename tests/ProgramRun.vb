@@ -56,6 +56,17 @@ Public MustInherit Class ProgramRun
     ''' Writes the libraries, runs the program with these arguments and waits for it to exit.
     ''' </summary>
     Protected Sub Run(ByVal iTunes As XElement, ByVal wmp As XElement, ParamArray arguments As String())
+        Using running As Process = StartProgram(iTunes, wmp, arguments)
+            Assert.True(running.WaitForExit(120000), "MusicBridge did not exit")
+            Assert.True(running.ExitCode = 255, running.StandardError.ReadToEnd())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Writes the libraries and starts the program with these arguments; with none, it opens its
+    ''' window for a user.
+    ''' </summary>
+    Protected Function StartProgram(ByVal iTunes As XElement, ByVal wmp As XElement, ParamArray arguments As String()) As Process
         iTunes.Save(Path.Combine(Folder, "iTunes.xml"))
         wmp.Save(Path.Combine(Folder, "WMP.xml"))
         Dim start As New ProcessStartInfo("mono") With {.UseShellExecute = False, .RedirectStandardError = True}
@@ -67,11 +78,8 @@ Public MustInherit Class ProgramRun
         start.Environment("ITUNES_LIBRARY") = Path.Combine(Folder, "iTunes.xml")
         start.Environment("WMP_LIBRARY") = Path.Combine(Folder, "WMP.xml")
         start.Environment("XDG_CONFIG_HOME") = Path.Combine(Folder, "config")
-        Using running As Process = Process.Start(start)
-            Assert.True(running.WaitForExit(120000), "MusicBridge did not exit")
-            Assert.True(running.ExitCode = 255, running.StandardError.ReadToEnd())
-        End Using
-    End Sub
+        Return Process.Start(start)
+    End Function
 
     ''' <summary>
     ''' An attribute of each element the path finds in a file of the folder ("" where it lacks
