@@ -399,7 +399,7 @@ Public Class Form1
         Me.doLibrarySync(syncDirection)
     End Sub
     Private Sub stopProcess(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
-        If syncThread.ThreadState = ThreadState.Running Then
+        If syncThread.IsAlive Then
             ' This is cleared before Abort so the worker's catch blocks, which test it, skip their
             ' error output.
             stopStatusProp = False

@@ -7,7 +7,7 @@ Public Class WindowCollection
 End Class
 
 ''' <summary>
-''' What only the main window offers, its prompts, clicked with xdotool on the
+''' What only the main window offers, the prompts and the Stop button, clicked with xdotool on the
 ''' display the tests run under. These tests run alone, so no other run's window covers a button.
 ''' </summary>
 <Collection("Window")>
@@ -41,6 +41,27 @@ Public Class WindowTests
                 Click(program, "No")
                 AwaitLog()
                 Assert.Equal("<Library/>", File.ReadAllText(export))
+            Finally
+                program.Kill()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Stop ends a running sync, though the sync mostly waits for the window to show its output.
+    ''' </summary>
+    <Fact>
+    Public Sub Stop_EndsTheRunningSync()
+        Dim names As IEnumerable(Of String) = Enumerable.Range(1, 2000).Select(Function(number) number.ToString())
+        Using program As Process = StartProgram(<iTunes Version="9.2"><%= names.Select(Function(name) Track("A", name, "Rating=100")) %></iTunes>,
+                                                <WMP><%= names.Select(Function(name) Media("A", name, "UserRating=99")) %></WMP>)
+            Try
+                Click(program, "Ratings")
+                Click(program, "Yes")
+                Thread.Sleep(1000)
+                Click(program, "STOP!")
+                Assert.Contains("User pressed the stop button", AwaitLog())
+                Assert.DoesNotContain("Finished", Log())
             Finally
                 program.Kill()
             End Try
