@@ -783,8 +783,11 @@ Public Class Form1
                                     If stopStatusProp = True Then
                                         AppendTextSafe("FAIL: " & iTunesFileOrCD.Location & vbNewLine, TxtOut)
                                         ' The WMP error queue was cleared at the top of this
-                                        ' iteration, so its last entry relates to this track.
-                                        AppendTextSafe(vbNewLine & "WMP Error Code: " & wmpPlayer.Error.item(wmpPlayer.Error.errorCount - 1).errorDescription & " " & Constants.vbNewLine, TxtOut)
+                                        ' iteration, so its last entry, if any, relates to this
+                                        ' track.
+                                        If wmpPlayer.Error.errorCount > 0 Then
+                                            AppendTextSafe(vbNewLine & "WMP Error Code: " & wmpPlayer.Error.item(wmpPlayer.Error.errorCount - 1).errorDescription & " " & Constants.vbNewLine, TxtOut)
+                                        End If
                                         AppendTextSafe(Constants.vbNewLine & "Error005: " & ex.Message & " " & Constants.vbNewLine, TxtOut)
                                     End If
                                 End Try
