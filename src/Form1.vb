@@ -536,6 +536,7 @@ Public Class Form1
     ''' <param name="syncDirection"></param>
     ''' <remarks></remarks>
     Private Sub doLibrarySync(ByVal syncDirection As syncTo)
+        Dim xmlWriter As XmlTextWriter
         Try
             Dim itunesAPI As New iTunesLib.iTunesAppClass
             Dim itunesPlayList As iTunesLib.IITLibraryPlaylist = itunesAPI.LibraryPlaylist
@@ -620,14 +621,15 @@ Public Class Form1
                 actionAllow = True
             End If
             'Set up an xmlfile if ratings are being exported
-            Dim xmlWriter As XmlTextWriter
-            ' If the file cannot be opened, the sync ends before any track is read.
+            ' If the file cannot be opened, the sync ends before any track is read, and the buttons
+            ' come back (in CLI mode, the run exits).
             If syncDirection = syncTo.iTunesRatingXMLExport And actionAllow = True Then
                 Try
                     xmlWriter = New XmlTextWriter(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\DraneRio\itunesRatings.xml", Nothing)
                 Catch ex As Exception
                     AppendTextSafe(Constants.vbNewLine & "The XML file is locked, try closing and reopening MusicBridge", TxtOut)
                     AppendTextSafe(Constants.vbNewLine & "Error003: " & ex.Message & " " & Constants.vbNewLine, TxtOut)
+                    enableButtons()
                     Exit Sub
                 End Try
 
@@ -836,6 +838,10 @@ Public Class Form1
                 AppendTextSafe(Constants.vbNewLine & "You pressed stop or there was an error" & Constants.vbNewLine, TxtOut)
                 AppendTextSafe(Constants.vbNewLine & "Error006: " & ex.Message & " " & Constants.vbNewLine, TxtOut)
             End If
+            ' A stopped or failed export closes its file, so the next export can open it.
+            If Not xmlWriter Is Nothing Then
+                xmlWriter.Close()
+            End If
             enableButtons()
         End Try
     End Sub
@@ -961,6 +967,10 @@ Public Class Form1
             AppendTextSafe(Constants.vbNewLine & "Error loading XML document", TxtOut)
             AppendTextSafe(Constants.vbNewLine & vbNewLine & "Error008: " & ex.Message & " " & Constants.vbNewLine, TxtOut)
         End Try
+        ' The document holds what it needs once loaded, so the file is closed before any entry
+        ' is read and can throw.
+        ratingsXML.Close()
+        ratingsXML = Nothing
         Dim node As XmlNode
         Try
             ' This relies on the export shape: an XML declaration first, then the Library element.
@@ -1014,8 +1024,6 @@ Public Class Form1
                 AppendTextSafe(Constants.vbNewLine & "Importing: " & ratingsName, TxtOut)
             Next
         End If
-        ratingsXML.Close()
-        ratingsXML = Nothing
     End Sub
     ''' <summary>
     ''' converts iTunes ratings into numbers readable by WMP
