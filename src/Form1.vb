@@ -262,7 +262,6 @@ Public Class Form1
         Dim promptSmart As Boolean = False
         For Each itunesSource In currentItSources
             If itunesSource.Kind = iTunesLib.ITSourceKind.ITSourceKindLibrary Then
-                itunesSource = CType(itunesSource, iTunesLib.IITSource)
                 Exit For
             End If
         Next
@@ -314,12 +313,10 @@ Public Class Form1
         Dim iTunesPlColl As iTunesLib.IITPlaylistCollection
         Dim wmpPlayerList As WMPLib.IWMPPlaylist
         Dim currentItSources As iTunesLib.IITSourceCollection = iTunesAPI.Sources
-        Dim ImLibPlaylist As iTunesLib.IITLibraryPlaylist = iTunesAPI.LibraryPlaylist
         Dim promptSmart As Boolean = False
         Dim errorFlag As Boolean = False
         For Each itunesSource In currentItSources
             If itunesSource.Kind = iTunesLib.ITSourceKind.ITSourceKindLibrary Then
-                itunesSource = CType(itunesSource, iTunesLib.IITSource)
                 Exit For
             End If
         Next
@@ -340,10 +337,9 @@ Public Class Form1
             For i As Integer = 0 To wmpPlayerList.count - 1
                 If wmpPlayerList.Item(i).getItemInfo("SyncOnly") = "" Then
                     Dim wmpPLItem As WMPLib.IWMPPlaylistArray = wmpPlayer.playlistCollection.getByName(wmpPlayerList.Item(i).name)
-                    Dim z As Integer = 0
                     Try
                         ' Only the first playlist returned for this name is used.
-                        Dim itemPl As WMPLib.IWMPPlaylist = wmpPLItem.Item(z)
+                        Dim itemPl As WMPLib.IWMPPlaylist = wmpPLItem.Item(0)
 
                         ' Static .wpl playlists are always included, and auto playlists only with
                         ' opt-in. Podcasts is skipped.
@@ -431,8 +427,7 @@ Public Class Form1
         ' Invoke blocks the worker until the UI thread applies the change, which keeps updates in
         ' call order.
         If button.InvokeRequired Then
-            Dim y As New SetButtonCallback(AddressOf Me.SetButton)
-            Me.Invoke(y, New Object() {[bool], button})
+            Me.Invoke(New SetButtonCallback(AddressOf Me.SetButton), New Object() {[bool], button})
         Else
             button.Enabled = [bool]
         End If
@@ -446,8 +441,7 @@ Public Class Form1
     Private Sub AppendTextSafe(ByVal text As String, ByVal textarea As TextBox)
         ' Output lines appear in the order the worker produced them because Invoke is synchronous.
         If textarea.InvokeRequired Then
-            Dim x As New AppendTextSafeCallback(AddressOf Me.AppendTextSafe)
-            Me.Invoke(x, New Object() {text, textarea})
+            Me.Invoke(New AppendTextSafeCallback(AddressOf Me.AppendTextSafe), New Object() {text, textarea})
         Else
             textarea.AppendText(text)
         End If
@@ -459,8 +453,7 @@ Public Class Form1
     ''' <remarks></remarks>
     Private Sub ClearTextSafe(ByVal textarea As TextBox)
         If textarea.InvokeRequired Then
-            Dim x As New ClearTextSafeCallback(AddressOf Me.ClearTextSafe)
-            Me.Invoke(x, New Object() {textarea})
+            Me.Invoke(New ClearTextSafeCallback(AddressOf Me.ClearTextSafe), New Object() {textarea})
         Else
             textarea.Clear()
         End If
@@ -542,9 +535,7 @@ Public Class Form1
             Dim itunesPlayList As iTunesLib.IITLibraryPlaylist = itunesAPI.LibraryPlaylist
             iTunesVersionProp = itunesAPI.Version
             Dim wmpPlayer As New WMPLib.WindowsMediaPlayer
-            Dim wmpPlayerList As WMPLib.IWMPPlaylist = wmpPlayer.mediaCollection.getByAttribute("MediaType", "Audio")
             Dim wmpPlayerMedCol As WMPLib.IWMPMediaCollection = wmpPlayer.mediaCollection
-            Dim wmpPlayerPl As WMPLib.IWMPPlaylist = wmpPlayer.mediaCollection.getByAttribute("MediaType", "PlayList")
 
             Dim iTunesFileOrCD As iTunesLib.IITFileOrCDTrack
             Dim iTunesItem As iTunesLib.IITTrack
@@ -1070,23 +1061,23 @@ Public Class Form1
         ' This is the reverse of moveiTunesRatings, so a rating copied one way and back keeps its
         ' value, for example 99→100→99.
         Dim RatingTranslate As String = WMPitem.getItemInfo("UserRating")
-        If RatingTranslate = CStr(99) Then
+        If RatingTranslate = "99" Then
             If Not itunesfile.Rating = 100 Then
                 itunesfile.Rating = 100
             End If
-        ElseIf RatingTranslate = CStr(75) Then
+        ElseIf RatingTranslate = "75" Then
             If Not itunesfile.Rating = 80 Then
                 itunesfile.Rating = 80
             End If
-        ElseIf RatingTranslate = CStr(50) Then
+        ElseIf RatingTranslate = "50" Then
             If Not itunesfile.Rating = 60 Then
                 itunesfile.Rating = 60
             End If
-        ElseIf RatingTranslate = CStr(25) Then
+        ElseIf RatingTranslate = "25" Then
             If Not itunesfile.Rating = 40 Then
                 itunesfile.Rating = 40
             End If
-        ElseIf RatingTranslate = CStr(1) Then
+        ElseIf RatingTranslate = "1" Then
             If Not itunesfile.Rating = 20 Then
                 itunesfile.Rating = 20
             End If
@@ -1218,8 +1209,7 @@ Public Class Form1
         ' Nothing means no match, and the caller then skips the track.
         Dim wmpPlCol As WMPLib.IWMPPlaylist = wmpMediaCol.getByAttribute("SourceURL", iTunesPath)
         If wmpPlCol.count > 0 Then
-            Dim wmpIt As WMPLib.IWMPMedia3 = wmpPlCol.Item(0)
-            Return wmpIt
+            Return wmpPlCol.Item(0)
         Else
             Return Nothing
         End If
