@@ -557,9 +557,9 @@ Public Class Form1
             If CLIMode = True Then
                 ' CLI mode never builds a prompt, so this preset is the only thing that lets a
                 ' command-line run proceed.
-                actionAllow = 1
+                actionAllow = True
             Else
-                actionAllow = 0
+                actionAllow = False
             End If
             Try
                 ' When a playlist sync has set iTunesCollection, only that playlist's tracks are
