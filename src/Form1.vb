@@ -413,23 +413,23 @@ Public Class Form1
     ''' </summary>
     ''' <remarks></remarks>
 #Region "Delegates for textarea"
-    Delegate Sub SetButtonCallback(ByVal [bool] As Boolean, ByVal button As Button)
+    Delegate Sub SetButtonCallback(ByVal enabled As Boolean, ByVal button As Button)
     Delegate Sub AppendTextSafeCallback(ByVal text As String, ByVal textarea As TextBox)
     Delegate Sub ClearTextSafeCallback(ByVal textarea As TextBox)
 #End Region
     ''' <summary>
     ''' Sets the control in a thread safe way
     ''' </summary>
-    ''' <param name="bool"></param>
+    ''' <param name="enabled"></param>
     ''' <param name="button"></param>
     ''' <remarks></remarks>
-    Private Sub SetButton(ByVal [bool] As Boolean, ByVal button As Button)
+    Private Sub SetButton(ByVal enabled As Boolean, ByVal button As Button)
         ' Invoke blocks the worker until the UI thread applies the change, which keeps updates in
         ' call order.
         If button.InvokeRequired Then
-            Me.Invoke(New SetButtonCallback(AddressOf Me.SetButton), New Object() {[bool], button})
+            Me.Invoke(New SetButtonCallback(AddressOf Me.SetButton), New Object() {enabled, button})
         Else
-            button.Enabled = [bool]
+            button.Enabled = enabled
         End If
     End Sub
     ''' <summary>
@@ -984,7 +984,7 @@ Public Class Form1
                 ratingsPath = ratingsPath.Substring(0, ratingsPath.LastIndexOf("\"))
                 ratingsPath = ratingsPath.Substring(ratingsPath.LastIndexOf("\")) & ratingFileName
                 Dim ratingsName As String = node.ChildNodes(i).ChildNodes(1).InnerXml
-                Dim ratingsRat As Integer = Convert.ToInt32(node.ChildNodes(i).ChildNodes(2).InnerXml)
+                Dim rating As Integer = Convert.ToInt32(node.ChildNodes(i).ChildNodes(2).InnerXml)
                 ' InnerXml returns escaped text, so an ampersand in a name or path comes back as
                 ' "&amp;". It has to be turned back before searching and comparing.
                 ratingsName = ratingsName.Replace("&amp;", "&")
@@ -992,18 +992,18 @@ Public Class Form1
                 Try
                     itunesSearch = libraryPlaylist.Search(ratingsName, iTunesLib.ITPlaylistSearchField.ITPlaylistSearchFieldSongNames)
                     If Not itunesSearch Is Nothing Then
-                        For Each itunesTrac As iTunesLib.IITTrack In itunesSearch
-                            If itunesTrac.Kind = iTunesLib.ITTrackKind.ITTrackKindFile Then
-                                Dim itTrac As iTunesLib.IITFileOrCDTrack = CType(itunesTrac, iTunesLib.IITFileOrCDTrack)
-                                Dim fName As String = itTrac.Location
-                                Dim fileTradNameF As String = fName.Substring(fName.LastIndexOf("\"))
-                                fName = fName.Substring(0, fName.LastIndexOf("\"))
-                                fName = fName.Substring(fName.LastIndexOf("\")) & fileTradNameF
+                        For Each itunesTrack As iTunesLib.IITTrack In itunesSearch
+                            If itunesTrack.Kind = iTunesLib.ITTrackKind.ITTrackKindFile Then
+                                Dim fileTrack As iTunesLib.IITFileOrCDTrack = CType(itunesTrack, iTunesLib.IITFileOrCDTrack)
+                                Dim trackPath As String = fileTrack.Location
+                                Dim trackFileName As String = trackPath.Substring(trackPath.LastIndexOf("\"))
+                                trackPath = trackPath.Substring(0, trackPath.LastIndexOf("\"))
+                                trackPath = trackPath.Substring(trackPath.LastIndexOf("\")) & trackFileName
                                 ' Tracks are found by song name first, then confirmed with the
                                 ' same folder-plus-file tail. Two files with the same title in
                                 ' different folders therefore keep their own ratings.
-                                If fName = ratingsPath Then
-                                    itunesTrac.Rating = ratingsRat
+                                If trackPath = ratingsPath Then
+                                    itunesTrack.Rating = rating
                                 End If
                             End If
                         Next
